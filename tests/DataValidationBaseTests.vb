@@ -103,7 +103,6 @@ Public Class DataValidationBaseTests
     <Fact>
     Public Sub SerializationCarriesDataOnly()
         Dim customer As New Customer With {.Name = "Ann", .City = "Rome"}
-        customer.IsDtoValid()
         customer.AddError("Name", "NAME_TAKEN")
         customer.AdditionalRequiredFields.Add("Email")
         Dim json = JsonConvert.SerializeObject(customer)
