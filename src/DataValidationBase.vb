@@ -329,9 +329,7 @@ Public MustInherit Class DataValidationBase(Of TModel)
     Public Property CustomErrors As List(Of DataValidationError)
     Public Overridable Function IsDtoValid() As ValidationResult Implements IValidationDto.IsDtoValid
         Dim ValidationRes As New ValidationResult With {.Status = StatusType.Success}
-        ' Any exception in this block is caught silently and the result keeps the status it had,
-        ' Success unless the error branch was reached; a validator without a public
-        ' CustomValidation method ends up here.
+        ' Any exception in this block is reported as an Error with its message as the reason.
         Try
             If DataValidator IsNot Nothing Then
                 ' Runs before CustomErrors is overwritten, so the previous run's custom entries
@@ -341,7 +339,8 @@ Public MustInherit Class DataValidationBase(Of TModel)
                 ' The result replaces CustomErrors and is merged into DataErrors only after
                 ' Validate, because ValidateProperty calls RemoveError for each property and would
                 ' wipe custom errors that share a property name.
-                CustomErrors = CType(mthodInvokeHelper.Invoke(DataValidator, New Object() {Me}), List(Of DataValidationError))
+                ' A validator without a public CustomValidation method has no custom errors.
+                CustomErrors = If(mthodInvokeHelper Is Nothing, Nothing, CType(mthodInvokeHelper.Invoke(DataValidator, New Object() {Me}), List(Of DataValidationError)))
                 mthodInvokeHelper = Nothing
             End If
             ' Runs even without a validator so required fields are still checked.
@@ -363,7 +362,8 @@ Public MustInherit Class DataValidationBase(Of TModel)
             End If
 
         Catch ex As Exception
-
+            ValidationRes.Status = StatusType.Error
+            ValidationRes.Reasons.Add(ex.GetBaseException().Message)
         End Try
         Return ValidationRes
     End Function
@@ -489,6 +489,7 @@ Public MustInherit Class DataValidationBase(Of TModel)
 
             End If
         Catch ex As Exception
+            AddError(columnName, ex.GetBaseException().Message)
         End Try
     End Sub
 

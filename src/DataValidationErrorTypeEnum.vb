@@ -5,6 +5,6 @@ Public Enum DataValidationErrorTypeEnum
     ''' <summary>
     ''' Warning is 0, so a default-initialized value reads as a warning.
     ''' </summary>
-    Warning = 0
-    [Error] = 1
+    <EnumMember> Warning = 0
+    <EnumMember> [Error] = 1
 End Enum

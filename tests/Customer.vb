@@ -42,17 +42,25 @@ Public Class Customer
     Public Property Subscribed As Boolean?
 End Class
 
-Public Class CustomerValidator
-    Implements IDtoValidator, IDtoCustomValidation(Of Customer)
+''' <summary>
+''' A validator with no CustomValidation method.
+''' </summary>
+Public Class EmailValidator
+    Implements IDtoValidator
 
     Public Function ValidateProperty(propertyName As String, value As Object) As String Implements IDtoValidator.ValidateProperty
         If propertyName = "Email" AndAlso value IsNot Nothing AndAlso Not CStr(value).Contains("@") Then Return "EMAIL_INVALID"
         Return Nothing
     End Function
+End Class
+
+Public Class CustomerValidator
+    Inherits EmailValidator
+    Implements IDtoCustomValidation(Of Customer)
 
     Public Function CustomValidation(Model As Customer) As List(Of DataValidationError) Implements IDtoCustomValidation(Of Customer).CustomValidation
         Dim errors As New List(Of DataValidationError)
-        If Model.City = "Nowhere" Then
+        If Model.City.Trim() = "Nowhere" Then
             errors.Add(New DataValidationError With {.PropertyName = "Address", .Description = "CITY_UNKNOWN", .ErrorType = DataValidationErrorTypeEnum.Error})
         End If
         Return errors

@@ -55,6 +55,13 @@ Public Class DataValidationBaseTests
             Assert.Empty(customer.DataErrors)
         Next
 
+        Dim withoutCustom As New Customer With {.Name = "Ann", .City = "Rome", .Email = "ann"}
+        withoutCustom.SetValidator(New EmailValidator())
+        Assert.Equal({"EMAIL_INVALID"}, withoutCustom.IsDtoValid().Reasons)
+        Dim throwing As New Customer With {.Name = "Ann"}
+        throwing.SetValidator(New CustomerValidator())
+        Assert.Equal(StatusType.Error, throwing.IsDtoValid().Status)
+
         Dim removed As New Customer
         removed.SetValidator(New CustomerValidator())
         removed.RemoveValidator()
@@ -116,6 +123,12 @@ Public Class DataValidationBaseTests
         Dim back = CType(serializer.ReadObject(stream), ValidationResult)
         Assert.Equal(StatusType.Error, back.Status)
         Assert.Equal({"IS_REQUIRED"}, back.Reasons)
+
+        serializer = New DataContractSerializer(GetType(DataValidationError))
+        stream = New MemoryStream()
+        serializer.WriteObject(stream, New DataValidationError With {.PropertyName = "Name", .ErrorType = DataValidationErrorTypeEnum.Error})
+        stream.Position = 0
+        Assert.Equal(DataValidationErrorTypeEnum.Error, CType(serializer.ReadObject(stream), DataValidationError).ErrorType)
     End Sub
 
     <Fact>
