@@ -60,6 +60,7 @@ Public Class CustomerValidator
 
     Public Function CustomValidation(Model As Customer) As List(Of DataValidationError) Implements IDtoCustomValidation(Of Customer).CustomValidation
         Dim errors As New List(Of DataValidationError)
+        ' Throws when City is Nothing, as a careless validator would.
         If Model.City.Trim() = "Nowhere" Then
             errors.Add(New DataValidationError With {.PropertyName = "Address", .Description = "CITY_UNKNOWN", .ErrorType = DataValidationErrorTypeEnum.Error})
         End If
