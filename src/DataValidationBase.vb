@@ -95,9 +95,9 @@ Public MustInherit Class DataValidationBase(Of TModel)
             ' When a property has several entries, one IS_REQUIRED entry is dropped so the screen
             ' shows the more specific message; a lone IS_REQUIRED is still returned, and warnings
             ' are included because they are also kept in DataErrors.
-            Dim IsRequiredOb As DataValidationError = returned.FirstOrDefault(Function(y) y.Description = "IS_REQUIRED")
-            If IsRequiredOb IsNot Nothing Then
-                returned.Remove(IsRequiredOb)
+            Dim isRequiredEntry As DataValidationError = returned.FirstOrDefault(Function(y) y.Description = "IS_REQUIRED")
+            If isRequiredEntry IsNot Nothing Then
+                returned.Remove(isRequiredEntry)
             End If
         End If
         Return returned
@@ -248,9 +248,9 @@ Public MustInherit Class DataValidationBase(Of TModel)
             Try
                 ' SetValidator("Shop.Rules", "CustomerValidator") makes this look for
                 ' Shop.Rules.CustomerValidator inside the assembly Shop.Rules.
-                Dim s = Assembly.Load(_assemblyValidator)
-                ty = s.GetType(_fullNameClassValidator)
-                s = Nothing
+                Dim validatorAssembly = Assembly.Load(_assemblyValidator)
+                ty = validatorAssembly.GetType(_fullNameClassValidator)
+                validatorAssembly = Nothing
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -335,13 +335,13 @@ Public MustInherit Class DataValidationBase(Of TModel)
                 ' Runs before CustomErrors is overwritten, so the previous run's custom entries
                 ' are removed by their old names, including names that are not properties.
                 RemoveAllErrors()
-                Dim mthodInvokeHelper As MethodInfo = DataValidator.GetType().GetMethod("CustomValidation")
+                Dim customValidationMethod As MethodInfo = DataValidator.GetType().GetMethod("CustomValidation")
                 ' The result replaces CustomErrors and is merged into DataErrors only after
                 ' Validate, because ValidateProperty calls RemoveError for each property and would
                 ' wipe custom errors that share a property name.
                 ' A validator without a public CustomValidation method has no custom errors.
-                CustomErrors = If(mthodInvokeHelper Is Nothing, Nothing, CType(mthodInvokeHelper.Invoke(DataValidator, New Object() {Me}), List(Of DataValidationError)))
-                mthodInvokeHelper = Nothing
+                CustomErrors = If(customValidationMethod Is Nothing, Nothing, CType(customValidationMethod.Invoke(DataValidator, New Object() {Me}), List(Of DataValidationError)))
+                customValidationMethod = Nothing
             End If
             ' Runs even without a validator so required fields are still checked.
             Validate()
@@ -449,22 +449,22 @@ Public MustInherit Class DataValidationBase(Of TModel)
         Get
             ' Rebuilt on every read from attribute-based and additional fields with duplicates
             ' removed; the setter ignores its value.
-            Dim ris As List(Of String) = New List(Of String)()
-            If RequiredFields IsNot Nothing Then ris.AddRange(RequiredFields)
-            If AdditionalRequiredFields IsNot Nothing Then ris.AddRange(AdditionalRequiredFields)
-            ris = ris.Distinct().ToList()
-            Return ris
+            Dim fields As List(Of String) = New List(Of String)()
+            If RequiredFields IsNot Nothing Then fields.AddRange(RequiredFields)
+            If AdditionalRequiredFields IsNot Nothing Then fields.AddRange(AdditionalRequiredFields)
+            fields = fields.Distinct().ToList()
+            Return fields
         End Get
     End Property
 
     Public Overridable Sub ValidateProperty(columnName As String)
-        Dim _anagType As System.Type = Me.[GetType]()
+        Dim objectType As System.Type = Me.[GetType]()
         Dim propertyInfo As PropertyInfo
         Dim val As Object = Nothing
-        Dim valStr As String = Nothing
-        Dim valStatic As String = Nothing
+        Dim validatorMessage As String = Nothing
+        Dim requiredMessage As String = Nothing
         Try
-            propertyInfo = _anagType.GetProperty(columnName)
+            propertyInfo = objectType.GetProperty(columnName)
             If propertyInfo IsNot Nothing Then
                 ' Clears only this property's Error entries so repeated validation does not pile
                 ' them up; warnings stay.
@@ -473,18 +473,18 @@ Public MustInherit Class DataValidationBase(Of TModel)
                 ' Contains is case-sensitive, unlike the exclusion match in Validate. The required
                 ' check and the validator can both add an error for the same property.
                 If AllRequiredFields.Contains(columnName) Then
-                    valStatic = ValidateRequiredField(val)
-                    If Not String.IsNullOrEmpty(valStatic) Then
-                        AddError(columnName, valStatic)
+                    requiredMessage = ValidateRequiredField(val)
+                    If Not String.IsNullOrEmpty(requiredMessage) Then
+                        AddError(columnName, requiredMessage)
                     End If
 
                 End If
 
                 If DataValidator Is Nothing Then Return
 
-                valStr = DataValidator.ValidateProperty(columnName, val)
-                If Not String.IsNullOrEmpty(valStr) Then
-                    AddError(columnName, valStr)
+                validatorMessage = DataValidator.ValidateProperty(columnName, val)
+                If Not String.IsNullOrEmpty(validatorMessage) Then
+                    AddError(columnName, validatorMessage)
                 End If
 
             End If
