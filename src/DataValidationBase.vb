@@ -89,8 +89,7 @@ Public MustInherit Class DataValidationBase(Of TModel)
     End Property
 
     Public Function GetErrors(prop As String) As System.Collections.IEnumerable Implements INotifyDataErrorInfo.GetErrors
-        Dim returned As New List(Of DataValidationError)
-        returned = DataErrors.Where(Function(x) x.PropertyName = prop).ToList
+        Dim returned As List(Of DataValidationError) = DataErrors.Where(Function(x) x.PropertyName = prop).ToList
         If returned.Count > 1 Then
             ' When a property has several entries, one IS_REQUIRED entry is dropped so the screen
             ' shows the more specific message; a lone IS_REQUIRED is still returned, and warnings
@@ -250,14 +249,12 @@ Public MustInherit Class DataValidationBase(Of TModel)
                 ' Shop.Rules.CustomerValidator inside the assembly Shop.Rules.
                 Dim validatorAssembly = Assembly.Load(_assemblyValidator)
                 ty = validatorAssembly.GetType(_fullNameClassValidator)
-                validatorAssembly = Nothing
             Catch ex As Exception
                 Return Nothing
             End Try
         Else
             Try
-                Dim x As Type = [GetType]()
-                Dim ValidatorName As String = x.FullName & "Validator"
+                Dim ValidatorName As String = [GetType]().FullName & "Validator"
                 ty = Type.GetType(ValidatorName)
             Catch ex As Exception
                 Return Nothing
@@ -341,7 +338,6 @@ Public MustInherit Class DataValidationBase(Of TModel)
                 ' wipe custom errors that share a property name.
                 ' A validator without a public CustomValidation method has no custom errors.
                 CustomErrors = If(customValidationMethod Is Nothing, Nothing, CType(customValidationMethod.Invoke(DataValidator, New Object() {Me}), List(Of DataValidationError)))
-                customValidationMethod = Nothing
             End If
             ' Runs even without a validator so required fields are still checked.
             Validate()
@@ -374,8 +370,7 @@ Public MustInherit Class DataValidationBase(Of TModel)
         If ExcludeRequiredFields IsNot Nothing Then
             If ExcludeRequiredFields.Count > 0 Then
                 For Each item In ExcludeRequiredFields
-                    Dim itemToRemove As String = ""
-                    itemToRemove = RequiredFields.FirstOrDefault(Function(x) x.ToUpper = item.ToUpper)
+                    Dim itemToRemove As String = RequiredFields.FirstOrDefault(Function(x) x.ToUpper = item.ToUpper)
                     If itemToRemove IsNot Nothing Then
                         RequiredFields.RemoveAt(RequiredFields.IndexOf(itemToRemove))
                     End If
@@ -521,7 +516,6 @@ Public MustInherit Class DataValidationBase(Of TModel)
                             Next
                         Next
                     Next
-                    properties = Nothing
                 Catch ex As Exception
                     _RequiredFields = New List(Of String)
                 End Try
