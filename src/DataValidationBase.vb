@@ -268,7 +268,7 @@ Public MustInherit Class DataValidationBase(Of TModel)
     ''' Usare questo Metodo se il validator ha una NameSpace diversa dal DTO,
     ''' in caso di Usare questa , Ricorda di inizializzare tutti i campi required dell'Oggetto
     ''' </summary>
-    ''' <param name="assembly">Nome dell? assembly dentro cui si trova il validator, se è nella stessa dll del tipo da validare basta passare una stringa vuota</param>
+    ''' <param name="assembly">Nome dell'assembly dentro cui si trova il validator, se è nella stessa dll del tipo da validare basta passare una stringa vuota</param>
     ''' <param name="classname">nome della classe che implementa la logica di validazione dto</param>
     Public Sub SetValidator(assembly As String, classname As String)
         ' With either argument empty only the name is cleared; a type or validator instance
